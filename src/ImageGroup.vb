@@ -18,8 +18,8 @@ Public Class ImageGroup
   Public Property Keeper As ImageGroupFileInfo
   Public Property IsManualKeeper As Boolean
 
-  Shared geo As New MagickGeometry(50)
-  Public Shared ReadSettings As IMagickReadSettings(Of UInt16) = New MagickReadSettings()
+  Shared geo As New MagickGeometry(50UI)
+  Public Shared ReadSettings As IMagickReadSettings(Of Byte) = New MagickReadSettings()
 
   Shared Sub New()
     ' Lets the JPEG decoder read at a reduced scale near 50x50, so large photos are never decoded

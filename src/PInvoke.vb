@@ -7,6 +7,11 @@ Friend Module PInvoke
     ''' </summary>
     Public Declare Unicode Function SHOpenWithDialog Lib "shell32.dll" (ByVal hWndParent As IntPtr, ByRef oOAI As tagOPENASINFO) As Integer
 
+    ''' <summary>
+    ''' Unix only: opens a native library with the given RTLD_ flags and returns its handle.
+    ''' </summary>
+    Public Declare Ansi Function dlopen Lib "libdl.so.2" (ByVal fileName As String, ByVal flags As Integer) As IntPtr
+
     <Flags()>
     Enum tagOPEN_AS_INFO_FLAGS
         OAIF_ALLOW_REGISTRATION = &H1           '/* Show "Always" checkbox */

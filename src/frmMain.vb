@@ -943,7 +943,7 @@ Public Class frmMain
           Try
             'Create new thumbnail
             thumb = New ImageGroupPictureBox()
-            thumb.Image = New Bitmap(New MemoryStream(group.ImageData.ToByteArray(CType(105, MagickFormat))))
+            thumb.Image = New Bitmap(New MemoryStream(group.ImageData.ToByteArray(MagickFormat.Jpeg)))
             thumb.Width = 50
             thumb.Height = 50
             thumb.SizeMode = PictureBoxSizeMode.Zoom
@@ -1016,7 +1016,7 @@ Public Class frmMain
     Try
       ' The full file is read on every mouse-over; if it cannot be read the preview is blanked.
       Dim img As New MagickImage(thumb.FileData.FullName)
-      pbPreview.Image = Image.FromStream(New MemoryStream(img.ToByteArray(CType(105, ImageMagick.MagickFormat))))
+      pbPreview.Image = Image.FromStream(New MemoryStream(img.ToByteArray(ImageMagick.MagickFormat.Jpeg)))
       img.Dispose()
     Catch ex As Exception
       pbPreview.Image = Nothing
@@ -1035,7 +1035,7 @@ Public Class frmMain
       thumb.Width = 80
       thumb.Height = 80
       thumb.SizeMode = PictureBoxSizeMode.Zoom
-      thumb.Image = Image.FromStream(New MemoryStream(selectedimage.ImageData.ToByteArray(CType(105, ImageMagick.MagickFormat))))
+      thumb.Image = Image.FromStream(New MemoryStream(selectedimage.ImageData.ToByteArray(ImageMagick.MagickFormat.Jpeg)))
       thumb.FileData = selectedimage.FileData
       thumb.ContextMenuStrip = mnuDuplicate
       ' The keeper is marked by a border, matched by full path.
@@ -1060,7 +1060,7 @@ Public Class frmMain
           thumb.Width = 80
           thumb.Height = 80
           thumb.SizeMode = PictureBoxSizeMode.Zoom
-          thumb.Image = Image.FromStream(New MemoryStream(dupeimg.ToByteArray(CType(105, ImageMagick.MagickFormat))))
+          thumb.Image = Image.FromStream(New MemoryStream(dupeimg.ToByteArray(ImageMagick.MagickFormat.Jpeg)))
           thumb.FileData = dupe
           thumb.ContextMenuStrip = mnuDuplicate
           If selectedimage.Keeper IsNot Nothing AndAlso selectedimage.Keeper.FullName = dupe.FullName Then

@@ -157,7 +157,7 @@ Public Class frmPreviewProcess
                                              If args.Delete Then
                                                  FileIO.FileSystem.DeleteFile(path, FileIO.UIOption.OnlyErrorDialogs, If(args.Permanently, FileIO.RecycleOption.DeletePermanently, FileIO.RecycleOption.SendToRecycleBin))
                                              Else
-                                                 IO.File.Move(path, GetSafeFileName(IO.Path.Combine(txtDestinationPath.Text, IO.Path.GetFileName(path))))
+                                                 IO.File.Move(path, GetSafeFileName(IO.Path.Combine(args.Destination, IO.Path.GetFileName(path))))
                                              End If
 
                                          Catch ex As Exception

@@ -59,10 +59,10 @@ Public Class frmTestTester
     result = tests(0).TestOutput(img1, img2)
     lblDifference.Text = $"{If(outcome, "Pass", "Fail")} - {result.Item3}"
 
-    ' Compare fills img3 with the Absolute-metric difference of the two images the test returned,
+    ' Compare returns the Absolute-metric difference image of the two images the test returned,
     ' not of the originals.
-    img3 = New MagickImage
-    result.Item1.Compare(result.Item2, ErrorMetric.Absolute, img3)
+    Dim distortion As Double
+    img3 = result.Item1.Compare(result.Item2, ErrorMetric.Absolute, distortion)
 
     pbImageComparison.Image = New Bitmap(New MemoryStream(img3.ToByteArray(MagickFormat.Icon)))
   End Sub

@@ -1,0 +1,19 @@
+Namespace My
+  Partial Friend Class MyApplication
+
+    <Global.System.Diagnostics.DebuggerStepThrough()>
+    Public Sub New()
+      MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+      Me.IsSingleInstance = False
+      Me.EnableVisualStyles = True
+      Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+    End Sub
+
+    <Global.System.Diagnostics.DebuggerStepThrough()>
+    Protected Overrides Sub OnCreateMainForm()
+      Me.MainForm = Global.AntiDitto.frmMain
+      ' Creating frmMain has loaded libgdiplus; no Magick call has been made yet.
+      PreloadMagickNative()
+    End Sub
+  End Class
+End Namespace
