@@ -54,4 +54,57 @@ Public MustInherit Class TestSupport
   Protected Sub WriteTestProfiles(json As String)
     File.WriteAllText(Path.Combine(WorkFolder, "testprofiles.json"), json)
   End Sub
+
+  ''' <summary>A test profile; each test is its type, then its parameters after a colon.</summary>
+  Protected Shared Function MakeProfile(name As String, ParamArray tests As String()) As TestProfile
+    Dim profile As New TestProfile With {.Name = name, .Tests = New TestProfileTestDefinitionCollection()}
+    For Each t In tests
+      Dim parts = t.Split(":"c)
+      profile.Tests.Add(New TestProfileTestDefinition With {.TestType = parts(0), .TestParameters = parts.Skip(1).ToArray()})
+    Next
+    Return profile
+  End Function
+
+  ''' <summary>The main form as the program makes it: the default instance, shown, so Load runs.</summary>
+  Protected Shared Function ShowMain() As frmMain
+    Dim main = Global.AntiDitto.My.MyProject.Forms.frmMain
+    main.Show()
+    Return main
+  End Function
+
+  ''' <summary>
+  ''' When the next modal dialog opens (a folder dialog, a message box, a window of the program), runs
+  ''' answer on it, as a user would; by default its accept button is pressed. The list gets the
+  ''' dialog's type name.
+  ''' </summary>
+  Protected Shared Function WhenDialogOpens(Optional answer As Action(Of Form) = Nothing) As List(Of String)
+    Dim answered As New List(Of String)
+    Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+    AddHandler t.Tick, Sub()
+                         Dim top = Application.OpenForms(Application.OpenForms.Count - 1)
+                         If top.Modal AndAlso top.Visible Then
+                           t.Stop()
+                           answered.Add(top.GetType().Name)
+                           If answer Is Nothing Then top.AcceptButton.PerformClick() Else answer(top)
+                         End If
+                       End Sub
+    t.Start()
+    Return answered
+  End Function
+
+  ''' <summary>
+  ''' Draws a 100x50 image in the working folder: a gradient with a bar near its top-left corner, so
+  ''' every turn and mirror of it differs. change, when given, alters it before it is written.
+  ''' </summary>
+  Protected Function MakeImage(name As String, gradient As String, Optional change As Action(Of MagickImage) = Nothing) As String
+    Dim file = Path.Combine(WorkFolder, name)
+    Directory.CreateDirectory(Path.GetDirectoryName(file))
+    Using img As New MagickImage($"gradient:{gradient}", New MagickReadSettings With {.Width = 100UI, .Height = 50UI})
+      Dim bar As New ImageMagick.Drawing.Drawables()
+      bar.FillColor(MagickColors.Yellow).Rectangle(5, 5, 40, 15).Draw(img)
+      If change IsNot Nothing Then change(img)
+      img.Write(file)
+    End Using
+    Return file
+  End Function
 End Class
