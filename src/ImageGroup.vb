@@ -62,7 +62,8 @@ Public Class ImageGroup
   End Sub
 
   ''' <summary>
-  ''' args must hold at least one selector, and only the first four are used. Missing positions get
+  ''' args must hold at least one selector, and only the first four are used: the first decides and
+  ''' each next one breaks the ties left by those before it. Missing positions get
   ''' the constant Nothing key, which leaves the order unchanged. The list always holds FileData, so
   ''' First has an element.
   ''' </summary>
@@ -71,9 +72,9 @@ Public Class ImageGroup
     files.AddRange(Duplicates)
     Return files _
       .IfThenElse(IsDesc(args(0)), Function(x) x.OrderByDescending(args(0)), Function(x) x.OrderBy(args(0))) _
-      .IfThenElse(IsDesc(DefaultSort(args, 1)), Function(x) x.OrderByDescending(DefaultSort(args, 1)), Function(x) x.OrderBy(DefaultSort(args, 1))) _
-      .IfThenElse(IsDesc(DefaultSort(args, 2)), Function(x) x.OrderByDescending(DefaultSort(args, 2)), Function(x) x.OrderBy(DefaultSort(args, 2))) _
-      .IfThenElse(IsDesc(DefaultSort(args, 3)), Function(x) x.OrderByDescending(DefaultSort(args, 3)), Function(x) x.OrderBy(DefaultSort(args, 3))) _
+      .IfThenElse(IsDesc(DefaultSort(args, 1)), Function(x) x.ThenByDescending(DefaultSort(args, 1)), Function(x) x.ThenBy(DefaultSort(args, 1))) _
+      .IfThenElse(IsDesc(DefaultSort(args, 2)), Function(x) x.ThenByDescending(DefaultSort(args, 2)), Function(x) x.ThenBy(DefaultSort(args, 2))) _
+      .IfThenElse(IsDesc(DefaultSort(args, 3)), Function(x) x.ThenByDescending(DefaultSort(args, 3)), Function(x) x.ThenBy(DefaultSort(args, 3))) _
       .First
   End Function
 

@@ -276,15 +276,7 @@ Public Class frmMain
         ' Groups without a keeper are skipped, so none of their files are discarded.
         If thumb.ImageGroup.Keeper IsNot Nothing Then
           ' Example: primary A, duplicates B and C, keeper B; A and C are sent for processing.
-          If thumb.ImageGroup.Keeper.FullName <> thumb.FileData.FullName Then
-            selectedFiles.Add(thumb.FileData)
-          End If
-
-          For Each dupe As ImageGroupFileInfo In thumb.ImageGroup.Duplicates
-            If dupe.FullName <> thumb.ImageGroup.Keeper.FullName Then
-              selectedFiles.Add(dupe)
-            End If
-          Next
+          selectedFiles.AddRange(thumb.ImageGroup.Discards(thumb.ImageGroup.Keeper))
         End If
       Next
 
