@@ -30,12 +30,13 @@ Public Class frmAutoSelectProfileEdit
             .Add("Image size")
             .Add("Image quality")
         End With
+        ' Mono's combo cells show and edit only Items, not a DataSource.
+        colTestType.Items.AddRange(types.ToArray())
     End Sub
 #End Region
 
 #Region "Form Events"
     Private Sub frmAutoSelectProfileEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
-        colTestType.DataSource = types
         For Each profile As AutoSelectProfile In profiles
             lstProfiles.Items.Add(profile)
         Next
@@ -125,6 +126,8 @@ Public Class frmAutoSelectProfileEdit
                 dgTests.Rows.Add(New Object() {sort.FieldName, sort.Descending})
             Next
         End If
+        ' Under Mono the cell already in edit mode would otherwise keep showing, and save, no field.
+        dgTests.RefreshEdit()
     End Sub
 
     Private Sub PopulateTestDefs()

@@ -16,10 +16,11 @@ Public Class frmTestProfileEdit
         types.Add("Colorless Compare")
         types.Add("Threshold Compare")
         types.Add("Rotated Compare")
+        ' Mono's combo cells show and edit only Items, not a DataSource.
+        colTestType.Items.AddRange(types.ToArray())
     End Sub
 
     Private Sub frmTestProfileEdit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        colTestType.DataSource = types
 
         For Each p In profiles
             lstProfiles.Items.Add(p)
@@ -122,6 +123,8 @@ Public Class frmTestProfileEdit
                     dgTests.Rows.Add(t.TestType, Join(t.TestParameters, ";"))
                 Next
             End If
+            ' Under Mono the cell already in edit mode would otherwise keep showing no type.
+            dgTests.RefreshEdit()
         End If
 
     End Sub
