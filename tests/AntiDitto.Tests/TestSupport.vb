@@ -75,7 +75,7 @@ Public MustInherit Class TestSupport
   ''' <summary>
   ''' When the next modal dialog opens (a folder dialog, a message box, a window of the program), runs
   ''' answer on it, as a user would; by default its accept button is pressed. The list gets the
-  ''' dialog's type name.
+  ''' dialog's type name, and what answer threw, if it threw.
   ''' </summary>
   Protected Shared Function WhenDialogOpens(Optional answer As Action(Of Form) = Nothing) As List(Of String)
     Dim answered As New List(Of String)
@@ -85,7 +85,12 @@ Public MustInherit Class TestSupport
                          If top.Modal AndAlso top.Visible Then
                            t.Stop()
                            answered.Add(top.GetType().Name)
-                           If answer Is Nothing Then top.AcceptButton.PerformClick() Else answer(top)
+                           Try
+                             If answer Is Nothing Then top.AcceptButton.PerformClick() Else answer(top)
+                           Catch ex As Exception
+                             answered.Add(ex.ToString())
+                             top.Close()
+                           End Try
                          End If
                        End Sub
     t.Start()
