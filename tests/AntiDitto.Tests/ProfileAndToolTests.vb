@@ -216,7 +216,7 @@ Public Class ProfileAndToolTests
   End Sub
 
   <Fact>
-  Public Sub AboutShowsTheProgramsNameAndExitClosesTheProgram()
+  Public Sub AboutShowsTheProgramsNameAndVersion()
     Dim main = ShowMain()
     Dim title As String = Nothing
     WhenDialogOpens(Sub(f)
@@ -225,7 +225,11 @@ Public Class ProfileAndToolTests
                     End Sub)
     main.mnuAbout.PerformClick()
     Assert.Equal($"AntiDitto {GetType(frmMain).Assembly.GetName().Version}", title)
+  End Sub
 
+  <Fact>
+  Public Sub ExitClosesTheMainWindow()
+    Dim main = ShowMain()
     main.mnuExit.PerformClick()
     Assert.True(main.IsDisposed)
   End Sub

@@ -6,7 +6,8 @@ Public Class StartTests
 
   <Fact>
   Public Sub StartShowsMainFormWithTestProfilesOfWorkingFolder()
-    WriteTestProfiles("[{""Name"":""Second"",""SortOrder"":2,""Tests"":[]},{""Name"":""First"",""SortOrder"":1,""Tests"":[]}]")
+    File.WriteAllText("testprofiles.json", "[{""Name"":""Second"",""SortOrder"":2,""Tests"":[]},{""Name"":""First"",""SortOrder"":1,""Tests"":[]}]")
+    File.WriteAllText("autoselectprofiles.json", "[{""Name"":""Newest"",""Sorts"":[]}]")
 
     Dim app As New Global.AntiDitto.My.MyApplication()
     GetType(Global.AntiDitto.My.MyApplication).GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
@@ -16,5 +17,7 @@ Public Class StartTests
     Assert.Equal({"First", "Second"}, main.lstTestProfile.Items.Cast(Of TestProfile).Select(Function(p) p.Name))
     Assert.Equal("First", CType(main.lstTestProfile.SelectedItem, TestProfile).Name)
     Assert.True(main.cmdStart.Enabled)
+    Assert.Equal("Newest", main.lstKeepCriteria.Items.Cast(Of AutoSelectProfile).Single().Name)
+    Assert.Null(main.lstKeepCriteria.SelectedItem)
   End Sub
 End Class

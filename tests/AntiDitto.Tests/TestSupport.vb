@@ -24,7 +24,7 @@ Public MustInherit Class TestSupport
     SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
   End Sub
 
-  Public Overridable Sub Dispose() Implements IDisposable.Dispose
+  Public Sub Dispose() Implements IDisposable.Dispose
     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
       f.Dispose()
     Next
@@ -45,15 +45,6 @@ Public MustInherit Class TestSupport
   Protected Shared Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
     Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
   End Function
-
-  Protected Shared Function GetPrivate(target As Object, name As String) As Object
-    Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
-  End Function
-
-  ''' <summary>Writes testprofiles.json in the working folder.</summary>
-  Protected Sub WriteTestProfiles(json As String)
-    File.WriteAllText(Path.Combine(WorkFolder, "testprofiles.json"), json)
-  End Sub
 
   ''' <summary>A test profile; each test is its type, then its parameters after a colon.</summary>
   Protected Shared Function MakeProfile(name As String, ParamArray tests As String()) As TestProfile
