@@ -196,11 +196,13 @@ Public Class ProfileAndToolTests
     tester.Show()
 
     tester.dlgOpenImage.FileName = Path.Combine(WorkFolder, "notimage.png")
-    Dim answered = WhenDialogOpens(Sub(f)
-                                     Dim message = WhenDialogOpens()
-                                     f.AcceptButton.PerformClick()
-                                   End Sub)
+    Dim message As List(Of String) = Nothing
+    WhenDialogOpens(Sub(f)
+                      message = WhenDialogOpens()
+                      f.AcceptButton.PerformClick()
+                    End Sub)
     tester.cmdLoadImage1.PerformClick()
+    Assert.Equal({"MessageBoxForm"}, message)
     Assert.Null(tester.pbImage1.Image)
 
     Dim refused = WhenDialogOpens()
