@@ -70,11 +70,11 @@ Public Class frmAutoSelectProfileEdit
     End Sub
 
     Private Sub txtName_Validated(sender As Object, e As EventArgs) Handles txtName.Validated
-        currentProfile.Name = txtName.Text
+        If currentProfile IsNot Nothing Then currentProfile.Name = txtName.Text
     End Sub
 
     Private Sub txtSortOrder_ValueChanged(sender As Object, e As EventArgs) Handles txtSortOrder.ValueChanged
-        currentProfile.SortOrder = txtSortOrder.Value
+        If currentProfile IsNot Nothing Then currentProfile.SortOrder = txtSortOrder.Value
     End Sub
 
     Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click

@@ -55,15 +55,15 @@ Public Class frmTestProfileEdit
     End Sub
 
     Private Sub txtName_Validated(sender As Object, e As EventArgs) Handles txtName.Validated
-        currentProfile.Name = txtName.Text
+        If currentProfile IsNot Nothing Then currentProfile.Name = txtName.Text
     End Sub
 
     Private Sub txtDescription_Validated(sender As Object, e As EventArgs) Handles txtDescription.Validated
-        currentProfile.Description = txtDescription.Text
+        If currentProfile IsNot Nothing Then currentProfile.Description = txtDescription.Text
     End Sub
 
     Private Sub txtSortOrder_ValueChanged(sender As Object, e As EventArgs) Handles txtSortOrder.ValueChanged
-        currentProfile.SortOrder = CInt(txtSortOrder.Value)
+        If currentProfile IsNot Nothing Then currentProfile.SortOrder = CInt(txtSortOrder.Value)
     End Sub
 
     Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click

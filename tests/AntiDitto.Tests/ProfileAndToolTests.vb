@@ -38,13 +38,14 @@ Public Class ProfileAndToolTests
     Assert.Equal({"Mine", "Old"}, Names(main.lstTestProfile.Items))
 
     Dim shownType As String = Nothing
+    ' Saved right after a delete, with no profile selected.
     WhenDialogOpens(Sub(f)
                       Dim editor = CType(f, frmTestProfileEdit)
-                      editor.lstProfiles.SelectedIndex = 0
-                      CallPrivate(editor.lstProfiles, "OnKeyUp", New KeyEventArgs(Keys.Delete))
-                      editor.lstProfiles.SelectedIndex = 0
+                      editor.lstProfiles.SelectedIndex = 1
                       shownType = editor.dgTests.EditingControl.Text
                       editor.txtSortOrder.Value = 5
+                      editor.lstProfiles.SelectedIndex = 0
+                      CallPrivate(editor.lstProfiles, "OnKeyUp", New KeyEventArgs(Keys.Delete))
                       editor.cmdClose.PerformClick()
                     End Sub)
     main.mnuManageExisting.PerformClick()

@@ -16,12 +16,16 @@ Public MustInherit Class TestSupport
   End Sub
 
   Protected ReadOnly WorkFolder As String
+  ''' <summary>What an event handler threw; the program ends on such an error, so a test fails.</summary>
+  Private ReadOnly handlerErrors As New List(Of String)
+  Private ReadOnly onHandlerError As ThreadExceptionEventHandler = Sub(s, e) handlerErrors.Add(e.Exception.ToString())
 
   Protected Sub New()
     WorkFolder = Path.Combine(Path.GetTempPath(), "antiditto-" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(WorkFolder)
     Environment.CurrentDirectory = WorkFolder
     SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+    AddHandler Application.ThreadException, onHandlerError
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
@@ -30,6 +34,8 @@ Public MustInherit Class TestSupport
     Next
     Environment.CurrentDirectory = Path.GetTempPath()
     Directory.Delete(WorkFolder, True)
+    RemoveHandler Application.ThreadException, onHandlerError
+    Assert.Empty(handlerErrors)
   End Sub
 
   ''' <summary>Pumps the message loop until the condition holds, failing after 30 seconds.</summary>
