@@ -157,7 +157,10 @@ Public Class frmPreviewProcess
                                              If args.Delete Then
                                                  FileIO.FileSystem.DeleteFile(path, FileIO.UIOption.OnlyErrorDialogs, If(args.Permanently, FileIO.RecycleOption.DeletePermanently, FileIO.RecycleOption.SendToRecycleBin))
                                              Else
-                                                 IO.File.Move(path, GetSafeFileName(IO.Path.Combine(args.Destination, IO.Path.GetFileName(path))))
+                                                 ' One move at a time, so no two files take the same free name.
+                                                 SyncLock args
+                                                     IO.File.Move(path, GetSafeFileName(IO.Path.Combine(args.Destination, IO.Path.GetFileName(path))))
+                                                 End SyncLock
                                              End If
 
                                          Catch ex As Exception

@@ -235,6 +235,18 @@ Public Class KeeperAndProcessTests
 
     Assert.Equal(Path.Combine(WorkFolder, "a (2).png"), frmPreviewProcess.GetSafeFileName(Path.Combine(WorkFolder, "a.png")))
     Assert.Equal(Path.Combine(WorkFolder, "b.png"), frmPreviewProcess.GetSafeFileName(Path.Combine(WorkFolder, "b.png")))
+
+    ' Files of one name, moved at once, each get a free name.
+    Dim sameName = Enumerable.Range(0, 300).Select(Function(n) New ImageGroupFileInfo With {.Name = "x.png", .DirectoryName = Directory.CreateDirectory($"d{n}").FullName}).ToArray()
+    Array.ForEach(sameName, Sub(f) File.WriteAllText(f.FullName, ""))
+    Dim preview As New frmPreviewProcess(sameName)
+    preview.Show()
+    WaitFor(Function() preview.grpCommands.Enabled)
+    preview.txtDestinationPath.Text = WorkFolder
+    preview.rdoMoveFiles.Checked = True
+    preview.cmdProcess.PerformClick()
+    WaitFor(Function() preview.DialogResult = DialogResult.OK)
+    Assert.Equal(302, Directory.GetFiles(WorkFolder).Length)
   End Sub
 
   <Fact>
