@@ -1126,6 +1126,11 @@ Public Class frmMain
     If thumbitem IsNot Nothing Then
       'Refresh
       thumbitem.DupeCount = thumbitem.ImageGroup.Duplicates.Count
+      ' A promoted primary brings its own file and picture.
+      If thumbitem.FileData IsNot thumbitem.ImageGroup.FileData Then
+        thumbitem.FileData = thumbitem.ImageGroup.FileData
+        thumbitem.Image = New Bitmap(New MemoryStream(thumbitem.ImageGroup.ImageData.ToByteArray(MagickFormat.Jpeg)))
+      End If
       thumbitem.Invalidate()
 
       ' A group left with only its primary is no longer a duplicate group, so its thumbnail is
@@ -1137,6 +1142,7 @@ Public Class frmMain
           selectedimage = Nothing
           ClearDuplicatePanel()
         End If
+        UpdateGroupsCount()
 
       End If
     End If

@@ -175,10 +175,14 @@ Public Class KeeperAndProcessTests
     Dim primary = group.FileData.Name
     Dim first = group.Duplicates(0).Name
     Dim last = group.Duplicates(1).Name
-    CallPrivate(GroupThumb(main, "a"), "OnClick", EventArgs.Empty)
+    Dim groupThumbA = GroupThumb(main, "a")
+    Dim oldPicture = groupThumbA.Image
+    CallPrivate(groupThumbA, "OnClick", EventArgs.Empty)
 
     ClickMenu(main.mnuDuplicate, main.mnuRemoveDuplicateContext, ShownThumb(main, primary))
     Assert.Equal(first, group.FileData.Name)
+    Assert.Same(group.FileData, groupThumbA.FileData)
+    Assert.NotSame(oldPicture, groupThumbA.Image)
     Assert.Equal({last}, group.Duplicates.Select(Function(f) f.Name))
     Assert.True(File.Exists(Path.Combine("imgs", primary)))
     Assert.Equal(2, main.pnlDuplicateThumbs.Controls.Count)
@@ -190,6 +194,7 @@ Public Class KeeperAndProcessTests
     Assert.True(File.Exists(Path.Combine("moved", last)))
     Assert.Empty(group.Duplicates)
     Assert.Single(main.pnlImageGroupThumbs.Controls)
+    Assert.Equal("Duplicate groups: 1", main.lblDuplicateGroups.Text)
     Assert.Empty(main.pnlDuplicateThumbs.Controls)
 
     CallPrivate(GroupThumb(main, "b"), "OnClick", EventArgs.Empty)
