@@ -36,6 +36,7 @@ Public Class frmMain
     ' loaded items.
     LoadTestProfiles()
     LoadAutoSelectProfiles()
+    SetControlPanelControlStatus()
 
     ' The first element is the program's own path; it has no / or - prefix and is not a folder, so
     ' ProcessCommandArgs passes over it.

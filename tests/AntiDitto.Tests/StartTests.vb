@@ -6,6 +6,11 @@ Public Class StartTests
 
   <Fact>
   Public Sub StartShowsMainFormWithTestProfilesOfWorkingFolder()
+    ' A first run, with no test profile yet, leaves Start and processing off.
+    Dim firstRun = ShowMain()
+    Assert.False(firstRun.cmdStart.Enabled Or firstRun.cmdProcessKeeps.Enabled Or firstRun.cmdProcessDiscards.Enabled)
+    firstRun.Dispose()
+
     File.WriteAllText("testprofiles.json", "[{""Name"":""Second"",""SortOrder"":2,""Tests"":[]},{""Name"":""First"",""SortOrder"":1,""Tests"":[]}]")
     File.WriteAllText("autoselectprofiles.json", "[{""Name"":""Newest"",""Sorts"":[]}]")
 
