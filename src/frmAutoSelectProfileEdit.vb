@@ -135,7 +135,7 @@ Public Class frmAutoSelectProfileEdit
         Dim sort As AutoSelectSortField
         If currentProfile IsNot Nothing Then
             For Each row As DataGridViewRow In dgTests.Rows
-                If Not String.IsNullOrEmpty(row.Cells(0).FormattedValue) Then
+                If Not String.IsNullOrEmpty(row.Cells(0).EditedFormattedValue) Then
                     sort = New AutoSelectSortField()
                     ' EditedFormattedValue includes a cell still in edit mode, so an unfinished
                     ' change is kept.

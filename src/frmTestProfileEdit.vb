@@ -135,10 +135,10 @@ Public Class frmTestProfileEdit
 
         If (currentProfile IsNot Nothing) Then
             For Each d As DataGridViewRow In dgTests.Rows
-                If Not String.IsNullOrEmpty(CStr(d.Cells(0).FormattedValue)) Then
+                If Not String.IsNullOrEmpty(CStr(d.Cells(0).EditedFormattedValue)) Then
                     td = New TestProfileTestDefinition()
-                    td.TestType = CStr(d.Cells(0).FormattedValue)
-                    td.TestParameters = CStr(d.Cells(1).FormattedValue).Split(";"c)
+                    td.TestType = CStr(d.Cells(0).EditedFormattedValue)
+                    td.TestParameters = CStr(d.Cells(1).EditedFormattedValue).Split(";"c)
                     tests.Add(td)
                 End If
             Next

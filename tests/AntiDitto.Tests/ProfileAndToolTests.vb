@@ -26,6 +26,10 @@ Public Class ProfileAndToolTests
                                      ' The cell in edit mode shows what was picked in it, as after a user's pick.
                                      editor.dgTests.RefreshEdit()
                                      editor.ValidateChildren()
+                                     ' A type picked in the new row, its cell still in edit mode, is kept.
+                                     editor.dgTests.CurrentCell = editor.dgTests.Rows(3).Cells(0)
+                                     editor.dgTests.BeginEdit(False)
+                                     CType(editor.dgTests.EditingControl, ComboBox).SelectedItem = "Exact Compare"
                                      editor.cmdClose.PerformClick()
                                    End Sub)
     main.mnuAddNew.PerformClick()
@@ -33,7 +37,7 @@ Public Class ProfileAndToolTests
     Assert.Equal({"frmTestProfileEdit"}, answered)
     Dim mine = TestProfileCollection.GetInstance().Single(Function(p) p.Name = "Mine")
     Assert.Equal("Visual, then rotated", mine.Description)
-    Assert.Equal({"Visual Compare", "Rotated Compare"}, mine.Tests.Select(Function(t) t.TestType))
+    Assert.Equal({"Visual Compare", "Rotated Compare", "Exact Compare"}, mine.Tests.Select(Function(t) t.TestType))
     Assert.Equal({"0.02", "x"}, mine.Tests(1).TestParameters)
     Assert.Equal({"Mine", "Old"}, Names(main.lstTestProfile.Items))
 
@@ -99,6 +103,10 @@ Public Class ProfileAndToolTests
                       editor.dgTests.Rows.Add("File date", False)
                       editor.dgTests.RefreshEdit()
                       editor.ValidateChildren()
+                      ' A field picked in the new row, its cell still in edit mode, is kept.
+                      editor.dgTests.CurrentCell = editor.dgTests.Rows(3).Cells(0)
+                      editor.dgTests.BeginEdit(False)
+                      CType(editor.dgTests.EditingControl, ComboBox).SelectedItem = "Image width"
                       editor.cmdClose.PerformClick()
                     End Sub)
     main.mnuAddNewAutoSelectProfile.PerformClick()
@@ -106,8 +114,8 @@ Public Class ProfileAndToolTests
     Dim saved = AutoSelectProfileCollection.GetInstance().Single()
     Assert.Equal("Biggest", saved.Name)
     Assert.Equal(3, saved.SortOrder)
-    Assert.Equal({"File size", "File date"}, saved.Sorts.Select(Function(s) s.FieldName))
-    Assert.Equal({True, False}, saved.Sorts.Select(Function(s) s.Descending))
+    Assert.Equal({"File size", "File date", "Image width"}, saved.Sorts.Select(Function(s) s.FieldName))
+    Assert.Equal({True, False, False}, saved.Sorts.Select(Function(s) s.Descending))
     Assert.Equal({"Biggest"}, Names(main.lstKeepCriteria.Items))
 
     WhenDialogOpens(Sub(f)
@@ -118,7 +126,7 @@ Public Class ProfileAndToolTests
                     End Sub)
     main.mnuManageExistingAutoSelectProfiles.PerformClick()
     Assert.Equal(4, AutoSelectProfileCollection.GetInstance().Single().SortOrder)
-    Assert.Equal({"File size", "File date"}, AutoSelectProfileCollection.GetInstance().Single().Sorts.Select(Function(s) s.FieldName))
+    Assert.Equal({"File size", "File date", "Image width"}, AutoSelectProfileCollection.GetInstance().Single().Sorts.Select(Function(s) s.FieldName))
 
     WhenDialogOpens(Sub(f)
                       Dim editor = CType(f, frmAutoSelectProfileEdit)
