@@ -48,9 +48,18 @@ Public Class frmTestTester
       Return
     End If
 
+    If lstTestProfiles.SelectedItem Is Nothing Then
+      MsgBox("Select a test profile first.", MsgBoxStyle.Exclamation)
+      Return
+    End If
+
     ' Only the first test of the selected profile is evaluated. Any further tests in the profile
     ' are ignored here.
     Dim tests As IImageTest() = CType(lstTestProfiles.SelectedItem, TestProfile).Tests.ToImageTests()
+    If tests.Length = 0 Then
+      MsgBox("The test profile holds no test to compare with.", MsgBoxStyle.Exclamation)
+      Return
+    End If
     Dim result As Tuple(Of MagickImage, MagickImage, Double)
 
     Dim outcome As Boolean = tests(0).Test(img1, img2)
@@ -73,6 +82,7 @@ Public Class frmTestTester
       Cursor = Cursors.WaitCursor
       Dim dlgTestProfileEdit As New frmTestProfileEdit()
       dlgTestProfileEdit.ShowDialog(Me)
+      dlgTestProfileEdit.Dispose()
 
       ' Profiles may have been added, removed or renamed in the dialog, so the list is rebuilt and
       ' the selection goes back to the first entry.

@@ -165,7 +165,7 @@ Public Class ProfileAndToolTests
     Dim a = MakeImage("a.png", "red-blue")
     Dim samePixels = MakeImage("a.bmp", "red-blue")
     Dim gray = MakeImage("gray.png", "red-blue", Sub(img) img.Grayscale())
-    Dim profiles As New TestProfileCollection From {MakeProfile("Visual", "Visual Compare:0.002", "Colorless Compare:0.005"), MakeProfile("Colorless", "Colorless Compare:0.005")}
+    Dim profiles As New TestProfileCollection From {MakeProfile("Visual", "Visual Compare:0.002", "Colorless Compare:0.005"), MakeProfile("Colorless", "Colorless Compare:0.005"), MakeProfile("Empty")}
     profiles.Save()
     Dim tester As New frmTestTester()
     tester.Show()
@@ -187,6 +187,11 @@ Public Class ProfileAndToolTests
     tester.lstTestProfiles.SelectedIndex = 1
     tester.cmdCompareImages.PerformClick()
     Assert.StartsWith("Pass - ", tester.lblDifference.Text)
+    ' A profile with no test has nothing to compare with.
+    tester.lstTestProfiles.SelectedIndex = 2
+    Dim refused = WhenDialogOpens()
+    tester.cmdCompareImages.PerformClick()
+    Assert.Equal({"MessageBoxForm"}, refused)
 
     WhenDialogOpens(Sub(f)
                       Dim editor = CType(f, frmTestProfileEdit)
@@ -195,11 +200,11 @@ Public Class ProfileAndToolTests
                       editor.cmdClose.PerformClick()
                     End Sub)
     tester.cmdEditTestProfiles.PerformClick()
-    Assert.Equal({"Colorless"}, Names(tester.lstTestProfiles.Items))
+    Assert.Equal({"Colorless", "Empty"}, Names(tester.lstTestProfiles.Items))
   End Sub
 
   <Fact>
-  Public Sub TestEvaluatorRefusesAFileThatIsNoImage()
+  Public Sub TestEvaluatorRefusesAFileThatIsNoImageAndComparingWithNoProfile()
     File.WriteAllText("notimage.png", "no image")
     Dim tester As New frmTestTester()
     tester.Show()
@@ -215,6 +220,16 @@ Public Class ProfileAndToolTests
     Assert.Null(tester.pbImage1.Image)
 
     Dim refused = WhenDialogOpens()
+    tester.cmdCompareImages.PerformClick()
+    Assert.Equal({"MessageBoxForm"}, refused)
+
+    ' Two images, but no test profile to compare them with.
+    tester.dlgOpenImage.FileName = MakeImage("a.png", "red-blue")
+    For Each load In {tester.cmdLoadImage1, tester.cmdLoadImage2}
+      WhenDialogOpens()
+      load.PerformClick()
+    Next
+    refused = WhenDialogOpens()
     tester.cmdCompareImages.PerformClick()
     Assert.Equal({"MessageBoxForm"}, refused)
   End Sub
