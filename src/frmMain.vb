@@ -743,7 +743,9 @@ Public Class frmMain
   End Sub
 
   Private Sub bwFileReader_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwFileReader.RunWorkerCompleted
-    If Not e.Cancelled Then
+    If e.Error IsNot Nothing Then
+      MsgBox($"Failed to read the files with error: {e.Error.GetBaseException().Message}")
+    ElseIf Not e.Cancelled Then
       Dim result As Tuple(Of Integer, Integer) = e.Result
       Invoke(Sub()
                pbFilesLoaded.Value = 100
@@ -755,6 +757,8 @@ Public Class frmMain
     End If
 
     Invoke(Sub()
+             ' With no files the loader never ran, so its completion cannot stop the clock.
+             If Not bwImageLoader.IsBusy Then tmrRuntime.Stop()
              SetControlPanelControlStatus()
              Return
            End Sub)

@@ -89,6 +89,14 @@ Public Class FindDuplicatesTests
     Assert.Equal("Images processed: 6/6", main.lblimagesProcessed.Text)
     Assert.NotNull(main.lblFilesLoadedComplete.Image)
     Assert.Equal("Duplicate groups: 2", main.lblDuplicateGroups.Text)
+
+    ' A file that cannot be read, here a link to nothing, ends the reading with a message.
+    Process.Start("ln", "-s missing imgs/broken.png").WaitForExit()
+    Dim message = WhenDialogOpens()
+    main.cmdStart.PerformClick()
+    WaitForSearch(main)
+    Assert.Equal({"MessageBoxForm"}, message)
+    Assert.Null(main.lblFilesLoadedComplete.Image)
   End Sub
 
   <Fact>
