@@ -20,9 +20,14 @@ Public Class ImageGroupCollection
         ' Tests run in array order, and the first one that passes ends the check for this group.
         For Each test In _tests
           If test.Test(item, newGroup) Then
-            foundDupe = True
-            item.HasDupes = True
-            item.Duplicates.Add(newGroup.FileData)
+            ' Groups tested at the same time can both match; the file joins only one of them.
+            SyncLock newGroup
+              If Not foundDupe Then
+                item.HasDupes = True
+                item.Duplicates.Add(newGroup.FileData)
+              End If
+              foundDupe = True
+            End SyncLock
             Exit For
           End If
         Next
@@ -37,9 +42,13 @@ Public Class ImageGroupCollection
         Sub(item, state, index)
           For Each test In _tests
             If test.Test(item, newGroup) Then
-              foundDupe = True
-              item.HasDupes = True
-              item.Duplicates.Add(newGroup.FileData)
+              SyncLock newGroup
+                If Not foundDupe Then
+                  item.HasDupes = True
+                  item.Duplicates.Add(newGroup.FileData)
+                End If
+                foundDupe = True
+              End SyncLock
               Exit For
             End If
           Next

@@ -924,44 +924,47 @@ Public Class frmMain
   Private Sub FillImageGroupPanel()
     Dim thumb As ImageGroupPictureBox
 
-    For n As Integer = 0 To images.Count - 1
-      'only add new thumbs...do not update existing
-      Dim group As ImageGroup = images.Item(n)
-      ' Only groups with duplicates get a thumbnail; a group with none yet gets one on a later
-      ' fill.
-      If group.Duplicates.Count > 0 Then
-        'Does the group have a thumb yet?
-        thumb = pnlImageGroupThumbs.Controls.Cast(Of ImageGroupPictureBox).FirstOrDefault(Function(x) x.ImageGroup Is group)
+    ' The loader adds groups and duplicates under this lock.
+    SyncLock imagesLock
+      For n As Integer = 0 To images.Count - 1
+        'only add new thumbs...do not update existing
+        Dim group As ImageGroup = images.Item(n)
+        ' Only groups with duplicates get a thumbnail; a group with none yet gets one on a later
+        ' fill.
+        If group.Duplicates.Count > 0 Then
+          'Does the group have a thumb yet?
+          thumb = pnlImageGroupThumbs.Controls.Cast(Of ImageGroupPictureBox).FirstOrDefault(Function(x) x.ImageGroup Is group)
 
-        ' Existing thumbnails only have their count refreshed; a group is matched by reference.
-        If thumb Is Nothing Then
-          ' A group whose thumbnail fails to build gets none now and is tried again on the next
-          ' fill.
-          Try
-            'Create new thumbnail
-            thumb = New ImageGroupPictureBox()
-            thumb.Image = New Bitmap(New MemoryStream(group.ImageData.ToByteArray(MagickFormat.Jpeg)))
-            thumb.Width = 50
-            thumb.Height = 50
-            thumb.SizeMode = PictureBoxSizeMode.Zoom
-            thumb.ImageGroup = group
-            thumb.FileData = group.FileData
-            thumb.ContextMenuStrip = mnuImageGroup
-            thumb.DupeCount = group.Duplicates.Count
-            AddHandler thumb.MouseEnter, AddressOf ShowPreview
-            AddHandler thumb.Click, AddressOf SelectImageGroup
+          ' Existing thumbnails only have their count refreshed; a group is matched by reference.
+          If thumb Is Nothing Then
+            ' A group whose thumbnail fails to build gets none now and is tried again on the next
+            ' fill.
+            Try
+              'Create new thumbnail
+              thumb = New ImageGroupPictureBox()
+              thumb.Image = New Bitmap(New MemoryStream(group.ImageData.ToByteArray(MagickFormat.Jpeg)))
+              thumb.Width = 50
+              thumb.Height = 50
+              thumb.SizeMode = PictureBoxSizeMode.Zoom
+              thumb.ImageGroup = group
+              thumb.FileData = group.FileData
+              thumb.ContextMenuStrip = mnuImageGroup
+              thumb.DupeCount = group.Duplicates.Count
+              AddHandler thumb.MouseEnter, AddressOf ShowPreview
+              AddHandler thumb.Click, AddressOf SelectImageGroup
 
-            'add to panel
-            pnlImageGroupThumbs.Controls.Add(thumb)
+              'add to panel
+              pnlImageGroupThumbs.Controls.Add(thumb)
 
-            ToolTip1.SetToolTip(thumb, "")
-          Catch ex As Exception
-          End Try
-        Else
-          thumb.DupeCount = thumb.ImageGroup.Duplicates.Count
+              ToolTip1.SetToolTip(thumb, "")
+            Catch ex As Exception
+            End Try
+          Else
+            thumb.DupeCount = thumb.ImageGroup.Duplicates.Count
+          End If
         End If
-      End If
-    Next
+      Next
+    End SyncLock
 
     UpdateGroupsCount()
   End Sub

@@ -57,13 +57,15 @@ Public Class ImageTestTests
     Assert.False(test.Test(a, Group(MakeImage("b.png", "green-black", Sub(img) img.Flip()))))
   End Sub
 
-  ''' <summary>Passes or throws as told, and counts its calls.</summary>
+  ''' <summary>Passes or throws as told, takes the time it is given, and counts its calls.</summary>
   Private Class FixedTest
     Implements IImageTest
     Public Passes As Boolean
     Public Calls As Integer
+    Public Delay As Integer
     Public Function Test(img1 As ImageGroup, img2 As ImageGroup) As Boolean Implements IImageTest.Test
       Threading.Interlocked.Increment(Calls)
+      Threading.Thread.Sleep(Delay)
       Return Passes
     End Function
     Public Function TestOutput(img1 As ImageGroup, img2 As ImageGroup) As Tuple(Of MagickImage, MagickImage, Double) Implements IImageTest.TestOutput
@@ -85,6 +87,11 @@ Public Class ImageTestTests
     Assert.True(images(0).HasDupes)
     Assert.Equal("a_copy.png", images(0).Duplicates.Single().Name)
     Assert.False(images(1).HasDupes)
+
+    ' A file that matches several groups tested at the same time joins only one of them.
+    Dim several As New ImageGroupCollection({New FixedTest With {.Passes = True, .Delay = 200}}) From {Group(a), Group(a), Group(a), Group(a)}
+    several.AddImage(Group(a))
+    Assert.Equal(1, several.Sum(Function(g) g.Duplicates.Count))
   End Sub
 
   <Fact>
