@@ -13,14 +13,18 @@ Public Class TestColorlessCompare
   End Sub
 
   Public Function Test(img1 As ImageGroup, img2 As ImageGroup) As Boolean Implements IImageTest.Test
-    Return TestOutput(img1, img2).Item3 <= _precision
+    Dim output = TestOutput(img1, img2)
+    ' The gray copies are made for this call alone.
+    output.Item1.Dispose()
+    output.Item2.Dispose()
+    Return output.Item3 <= _precision
   End Function
 
   Public Function TestOutput(img1 As ImageGroup, img2 As ImageGroup) As Tuple(Of MagickImage, MagickImage, Double) Implements IImageTest.TestOutput
     ' Clones keep Grayscale from altering the shared ImageData. The gray copies are returned so
     ' the difference image shows them.
-    Dim firstImage As New MagickImage(img1.ImageData.Clone())
-    Dim secondImage As New MagickImage(img2.ImageData.Clone())
+    Dim firstImage = CType(img1.ImageData.Clone(), MagickImage)
+    Dim secondImage = CType(img2.ImageData.Clone(), MagickImage)
 
     firstImage.Grayscale()
     secondImage.Grayscale()

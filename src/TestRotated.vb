@@ -13,7 +13,10 @@ Public Class TestRotated
   End Sub
 
   Public Function Test(img1 As ImageGroup, img2 As ImageGroup) As Boolean Implements IImageTest.Test
-    If TestOutput(img1, img2).Item3 <= _precision Then
+    Dim output = TestOutput(img1, img2)
+    ' Only the turned copy is this call's own; the first image is img1's shared ImageData.
+    output.Item2.Dispose()
+    If output.Item3 <= _precision Then
       Return True
     Else
       Return False
@@ -22,7 +25,7 @@ Public Class TestRotated
 
   Public Function TestOutput(img1 As ImageGroup, img2 As ImageGroup) As Tuple(Of ImageMagick.MagickImage, ImageMagick.MagickImage, Double) Implements IImageTest.TestOutput
     ' All rotations act on this clone, so img2's ImageData stays unchanged between calls.
-    Dim rot As New MagickImage(img2.ImageData.Clone())
+    Dim rot = CType(img2.ImageData.Clone(), MagickImage)
     Dim result As IMagickErrorInfo
 
     rot.Rotate(90)

@@ -14,7 +14,11 @@ Public Class TestThreshold
 
   Public Function Test(img1 As ImageGroup, img2 As ImageGroup) As Boolean Implements IImageTest.Test
     ' Any remaining difference fails, because the pass bound is zero error, not a precision.
-    If TestOutput(img1, img2).Item3 <= 0 Then
+    Dim output = TestOutput(img1, img2)
+    ' The black and white copies are made for this call alone.
+    output.Item1.Dispose()
+    output.Item2.Dispose()
+    If output.Item3 <= 0 Then
       Return True
     Else
       Return False
@@ -23,8 +27,8 @@ Public Class TestThreshold
 
   Public Function TestOutput(img1 As ImageGroup, img2 As ImageGroup) As Tuple(Of MagickImage, MagickImage, Double) Implements IImageTest.TestOutput
     ' Clones keep Threshold from altering the shared ImageData.
-    Dim firstImage As New MagickImage(img1.ImageData.Clone())
-    Dim secondImage As New MagickImage(img2.ImageData.Clone())
+    Dim firstImage = CType(img1.ImageData.Clone(), MagickImage)
+    Dim secondImage = CType(img2.ImageData.Clone(), MagickImage)
 
     firstImage.Threshold(New Percentage(_threshold))
     secondImage.Threshold(New Percentage(_threshold))
