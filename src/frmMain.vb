@@ -984,6 +984,11 @@ Public Class frmMain
     pbPreview.Image = Nothing
     ClearDuplicatePanel()
     pnlImageGroupThumbs.Controls.Clear()
+    ' The selected group went with its thumbnail, so the group operations have nothing to act on.
+    selectedimage = Nothing
+    mnuRemoveSelectedImageGroup.Enabled = False
+    mnuMoveSelectedTo.Enabled = False
+    mnuDeleteSelected.Enabled = False
 
     UpdateGroupsCount()
   End Sub

@@ -151,6 +151,7 @@ Public Class frmPreviewProcess
         Dim args = CType(e.Argument, WorkerArgs)
         Dim globalIndex As Integer = 0
         Dim totalResults = args.Files.Count
+        Dim failures As New Concurrent.ConcurrentQueue(Of String)
 
         Parallel.ForEach(args.Files, Sub(path As String, state As ParallelLoopState, index As Long)
                                          Try
@@ -164,7 +165,7 @@ Public Class frmPreviewProcess
                                              End If
 
                                          Catch ex As Exception
-
+                                             failures.Enqueue($"{path}: {ex.Message}")
                                          End Try
                                          ' Iterations run in parallel, so the count needs an
                                          ' atomic increment; files that fail still count.
@@ -183,7 +184,7 @@ Public Class frmPreviewProcess
                                              state.Stop()
                                          End If
                                      End Sub)
-        e.Result = totalResults
+        e.Result = failures
     End Sub
 
     Private Sub bwProcessor_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bwProcessor.ProgressChanged
@@ -193,6 +194,8 @@ Public Class frmPreviewProcess
     Private Sub bwProcessor_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwProcessor.RunWorkerCompleted
         ' After a cancel the dialog stays open and files already moved or deleted stay that way.
         If Not e.Cancelled Then
+            Dim failures As Concurrent.ConcurrentQueue(Of String) = e.Result
+            If failures.Count > 0 Then MsgBox($"Failed to process these files:{vbNewLine}{String.Join(vbNewLine, failures)}")
             DialogResult = DialogResult.OK
             Me.Close()
         End If

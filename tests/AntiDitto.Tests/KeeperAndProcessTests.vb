@@ -128,18 +128,24 @@ Public Class KeeperAndProcessTests
     ClickMenu(main.mnuDuplicate, main.mnuRemoveDuplicateContext, ShownThumb(main, removed))
     Dim keeper = {"a.png", "a_copy.png", "a_copy2.png"}.Where(Function(n) n <> removed).Max()
     main.lstKeepCriteria.SelectedIndex = 0
+    Dim message As List(Of String) = Nothing
 
     WhenDialogOpens(Sub(f)
                       Dim preview = CType(f, frmPreviewProcess)
                       WaitFor(Function() preview.grpCommands.Enabled)
                       preview.rdoDeleteFiles.Checked = True
                       preview.chkSkipRecycleBin.Checked = True
+                      ' A file gone since the search cannot be deleted, and the user is told.
+                      File.Delete("imgs/b.png")
+                      message = WhenDialogOpens()
                       preview.cmdProcess.PerformClick()
                     End Sub)
     main.cmdProcessDiscards.PerformClick()
 
+    Assert.Equal({"MessageBoxForm"}, message)
     Assert.Equal({removed, keeper, "b_copy.png"}.OrderBy(Function(n) n), Directory.GetFiles("imgs").Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
     Assert.Empty(main.pnlImageGroupThumbs.Controls)
+    Assert.False(main.mnuRemoveSelectedImageGroup.Enabled Or main.mnuMoveSelectedTo.Enabled Or main.mnuDeleteSelected.Enabled)
   End Sub
 
   <Fact>
