@@ -53,7 +53,9 @@ Public Class ImageGroupPictureBox
     If Me.BorderStyle = BorderStyle.FixedSingle Then
       ' A 2-pixel green frame is drawn over the normal border. Width - 2 keeps the right and
       ' bottom edges inside the control.
-      pe.Graphics.DrawRectangle(New Pen(Brushes.Green, 2), New Rectangle(0, 0, Me.Width - 2, Me.Height - 2))
+      Using framePen As New Pen(Brushes.Green, 2)
+        pe.Graphics.DrawRectangle(framePen, New Rectangle(0, 0, Me.Width - 2, Me.Height - 2))
+      End Using
     End If
 
     If Not Me.ImageGroup Is Nothing Then
@@ -82,6 +84,12 @@ Public Class ImageGroupPictureBox
 
     ' A new font is created on each paint, so it is disposed here to avoid leaking GDI handles.
     font.Dispose()
+  End Sub
+
+  Protected Overrides Sub Dispose(disposing As Boolean)
+    ' Every box is given a picture made for it alone, so the picture goes with the box.
+    If disposing Then Me.Image?.Dispose()
+    MyBase.Dispose(disposing)
   End Sub
 
 End Class

@@ -1020,9 +1020,11 @@ Public Class frmMain
     Dim thumb As ImageGroupPictureBox = s
     Try
       ' The full file is read on every mouse-over; if it cannot be read the preview is blanked.
-      Dim img As New MagickImage(thumb.FileData.FullName)
-      pbPreview.Image = Image.FromStream(New MemoryStream(img.ToByteArray(ImageMagick.MagickFormat.Jpeg)))
-      img.Dispose()
+      Using img As New MagickImage(thumb.FileData.FullName)
+        Dim shown = pbPreview.Image
+        pbPreview.Image = Image.FromStream(New MemoryStream(img.ToByteArray(ImageMagick.MagickFormat.Jpeg)))
+        shown?.Dispose()
+      End Using
     Catch ex As Exception
       pbPreview.Image = Nothing
     End Try
@@ -1084,6 +1086,9 @@ Public Class frmMain
   End Sub
 
   Private Sub ClearDuplicatePanel()
+    For Each thumb As Control In pnlDuplicateThumbs.Controls.Cast(Of Control).ToArray()
+      thumb.Dispose()
+    Next
     pnlDuplicateThumbs.Controls.Clear()
   End Sub
 

@@ -56,6 +56,9 @@ Public Class frmPreviewProcess
 
 
     Private Sub lstPageNumber_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstPageNumber.SelectedIndexChanged
+        For Each thumb As Control In pnlProcessImages.Controls.Cast(Of Control).ToArray()
+            thumb.Dispose()
+        Next
         pnlProcessImages.Controls.Clear()
         lstPageNumber.Enabled = False
         ' The list stays disabled until the page finishes loading, so this never starts the worker
@@ -115,15 +118,15 @@ Public Class frmPreviewProcess
             Parallel.ForEach(items, Sub(file As ImageGroupFileInfo, state As ParallelLoopState, index As Long)
                                         Try
 
-                                            Dim image As New MagickImage(file.FullName, ImageGroup.ReadSettings)
+                                            Using image As New MagickImage(file.FullName, ImageGroup.ReadSettings)
 
-                                            Dim control As New ImageGroupPictureBox With {.FileData = file, .Width = 50, .Height = 50, .SizeMode = PictureBoxSizeMode.Zoom, .Image = New Bitmap(New IO.MemoryStream(image.ToByteArray(MagickFormat.Jpeg)))}
+                                                Dim control As New ImageGroupPictureBox With {.FileData = file, .Width = 50, .Height = 50, .SizeMode = PictureBoxSizeMode.Zoom, .Image = New Bitmap(New IO.MemoryStream(image.ToByteArray(MagickFormat.Jpeg)))}
 
-                                            image.Dispose()
-                                            ' The percentage is unused; the control rides in
-                                            ' UserState so it is added to the panel on the UI
-                                            ' thread.
-                                            bwFileReader.ReportProgress(0, control)
+                                                ' The percentage is unused; the control rides in
+                                                ' UserState so it is added to the panel on the UI
+                                                ' thread.
+                                                bwFileReader.ReportProgress(0, control)
+                                            End Using
 
                                         Catch ex As Exception
                                         End Try
@@ -132,6 +135,11 @@ Public Class frmPreviewProcess
     End Sub
 
     Private Sub bwFileReader_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bwFileReader.ProgressChanged
+        ' Once the dialog has closed there is no window left to show the thumbnail in.
+        If Not IsHandleCreated Then
+            CType(e.UserState, IDisposable).Dispose()
+            Return
+        End If
         With CType(e.UserState, ImageGroupPictureBox)
             AddHandler .MouseEnter, AddressOf ShowPreview
             Invoke(New Action(Sub()
@@ -141,6 +149,7 @@ Public Class frmPreviewProcess
     End Sub
 
     Private Sub bwFileReader_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwFileReader.RunWorkerCompleted
+        If Not IsHandleCreated Then Return
         Invoke(New Action(Sub()
                               grpCommands.Enabled = True
                               lstPageNumber.Enabled = True
@@ -209,9 +218,11 @@ Public Class frmPreviewProcess
     Private Sub ShowPreview(s As Object, e As EventArgs)
         Dim pb As ImageGroupPictureBox = CType(s, ImageGroupPictureBox)
         Try
-            Dim img = New MagickImage(pb.FileData.FullName)
-            pbPreview.Image = Image.FromStream(New IO.MemoryStream(img.ToByteArray(MagickFormat.Jpeg)))
-            img.Dispose()
+            Using img = New MagickImage(pb.FileData.FullName)
+                Dim shown = pbPreview.Image
+                pbPreview.Image = Image.FromStream(New IO.MemoryStream(img.ToByteArray(MagickFormat.Jpeg)))
+                shown?.Dispose()
+            End Using
         Catch ex As Exception
             pbPreview.Image = Nothing
         End Try

@@ -136,6 +136,12 @@ Public Class FindDuplicatesTests
     Assert.EndsWith("50x100", main.ToolTip1.GetToolTip(rotated))
     CallPrivate(rotated, "OnMouseEnter", EventArgs.Empty)
     Assert.Equal(New Size(50, 100), main.pbPreview.Image.Size)
+
+    ' Selecting a group again drops the thumbnails shown before, pictures and all.
+    Dim picture = rotated.Image
+    CallPrivate(thumb, "OnClick", EventArgs.Empty)
+    Assert.All(shown, Sub(t) Assert.True(t.IsDisposed))
+    Assert.Throws(Of ArgumentException)(Function() picture.Width)
   End Sub
 
   <Fact>

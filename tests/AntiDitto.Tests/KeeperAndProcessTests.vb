@@ -262,11 +262,27 @@ Public Class KeeperAndProcessTests
 
   <Fact>
   Public Sub PreviewListsPagesOf500()
-    Dim preview As New frmPreviewProcess(Enumerable.Range(0, 1001).Select(Function(n) FileInfo($"{n}.png", 1)).ToArray())
+    MakeImage("a.png", "red-blue")
+    Dim preview As New frmPreviewProcess(Enumerable.Range(0, 1001).Select(Function(n) New ImageGroupFileInfo With {.Name = "a.png", .DirectoryName = WorkFolder}).ToArray())
     preview.Show()
     WaitFor(Function() preview.grpCommands.Enabled)
 
     Assert.Equal({"Images page 1", "Images page 2", "Images page 3"}, preview.lstPageNumber.Items.Cast(Of String))
     Assert.Equal("Move 1001 Files", preview.rdoMoveFiles.Text)
+
+    ' Another page drops the thumbnails of the page left, pictures and all.
+    Dim firstPage = preview.pnlProcessImages.Controls.Cast(Of ImageGroupPictureBox).ToArray()
+    Dim picture = firstPage(0).Image
+    preview.lstPageNumber.SelectedIndex = 2
+    WaitFor(Function() preview.lstPageNumber.Enabled)
+    Assert.Equal(500, firstPage.Length)
+    Assert.Single(preview.pnlProcessImages.Controls)
+    Assert.All(firstPage, Sub(t) Assert.True(t.IsDisposed))
+    Assert.Throws(Of ArgumentException)(Function() picture.Width)
+
+    ' Closed while a page still loads, the dialog takes no more thumbnails.
+    preview.lstPageNumber.SelectedIndex = 0
+    preview.Close()
+    WaitFor(Function() Not CType(CallPrivate(preview, "get_bwFileReader"), ComponentModel.BackgroundWorker).IsBusy)
   End Sub
 End Class

@@ -24,9 +24,32 @@ Public MustInherit Class TestSupport
     WorkFolder = Path.Combine(Path.GetTempPath(), "antiditto-" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(WorkFolder)
     Environment.CurrentDirectory = WorkFolder
-    SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+    WindowsFormsSynchronizationContext.AutoInstall = False
+    SynchronizationContext.SetSynchronizationContext(New RecordingContext With {.Errors = handlerErrors})
     AddHandler Application.ThreadException, onHandlerError
   End Sub
+
+  ''' <summary>
+  ''' Records what a posted callback, such as a worker's event handler, throws: Windows hands it to
+  ''' ThreadException, where Mono drops it.
+  ''' </summary>
+  Private Class RecordingContext
+    Inherits SynchronizationContext
+    Public Errors As List(Of String)
+    Private ReadOnly forms As New WindowsFormsSynchronizationContext()
+    Public Overrides Sub Send(d As SendOrPostCallback, state As Object)
+      forms.Send(d, state)
+    End Sub
+    Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+      forms.Post(Sub(s)
+                    Try
+                      d(s)
+                    Catch ex As Exception
+                      Errors.Add(ex.ToString())
+                    End Try
+                  End Sub, state)
+    End Sub
+  End Class
 
   Public Sub Dispose() Implements IDisposable.Dispose
     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
