@@ -735,8 +735,6 @@ Public Class frmMain
     Invoke(Sub()
              pbFilesLoaded.Value = e.ProgressPercentage
              lblFilesLoaded.Text = String.Format(FILES_LOADED_FORMAT, result.Item1, result.Item2)
-             Return
-
            End Sub)
 
 
@@ -751,8 +749,6 @@ Public Class frmMain
                pbFilesLoaded.Value = 100
                lblFilesLoadedComplete.Image = My.Resources.checkmark
                lblFilesLoaded.Text = String.Format(FILES_LOADED_FORMAT, result.Item1, result.Item2)
-               Return
-
              End Sub)
     End If
 
@@ -760,7 +756,6 @@ Public Class frmMain
              ' With no files the loader never ran, so its completion cannot stop the clock.
              If Not bwImageLoader.IsBusy Then tmrRuntime.Stop()
              SetControlPanelControlStatus()
-             Return
            End Sub)
 
   End Sub
@@ -806,7 +801,6 @@ Public Class frmMain
              lblImagesProcessed.Text = String.Format(IMAGES_PROCESSED_FORMAT, result.Item1, result.Item2)
 
              FillImageGroupPanel()
-             Return
            End Sub)
 
   End Sub
@@ -818,8 +812,6 @@ Public Class frmMain
                pbImagesProcessed.Value = 100
                lblImagesProcessedComplete.Image = My.Resources.checkmark
                lblImagesProcessed.Text = String.Format(IMAGES_PROCESSED_FORMAT, result.Item1, result.Item2)
-               Return
-
              End Sub)
     End If
 
@@ -831,7 +823,6 @@ Public Class frmMain
              SetControlPanelControlStatus()
              ' A final fill picks up groups added after the last progress report.
              FillImageGroupPanel()
-             Return
            End Sub)
 
   End Sub
@@ -977,8 +968,7 @@ Public Class frmMain
     pbImagesProcessed.Value = 0
     lblFilesLoadedComplete.Image = Nothing
     lblImagesProcessedComplete.Image = Nothing
-    ' Resets the clock display to 0:00:00.
-    lblTimeElapsed.Text = $"{0}:{0:00}:{0:00}"
+    lblTimeElapsed.Text = "0:00:00"
 
     'Delete stuff
     pbPreview.Image = Nothing
