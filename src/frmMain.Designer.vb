@@ -49,7 +49,7 @@ Partial Class frmMain
     Me.lblFilesLoaded = New System.Windows.Forms.ToolStripStatusLabel()
     Me.pbFilesLoaded = New System.Windows.Forms.ToolStripProgressBar()
     Me.lblFilesLoadedComplete = New System.Windows.Forms.ToolStripStatusLabel()
-    Me.lblimagesProcessed = New System.Windows.Forms.ToolStripStatusLabel()
+    Me.lblImagesProcessed = New System.Windows.Forms.ToolStripStatusLabel()
     Me.pbImagesProcessed = New System.Windows.Forms.ToolStripProgressBar()
     Me.lblImagesProcessedComplete = New System.Windows.Forms.ToolStripStatusLabel()
     Me.lblDuplicateGroups = New System.Windows.Forms.ToolStripStatusLabel()
@@ -65,7 +65,7 @@ Partial Class frmMain
     Me.mnuView = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuCommandPanel = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuTools = New System.Windows.Forms.ToolStripMenuItem()
-    Me.mnutestProfiles = New System.Windows.Forms.ToolStripMenuItem()
+    Me.mnuTestProfiles = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuAddNew = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuManageExisting = New System.Windows.Forms.ToolStripMenuItem()
     Me.mnuImportFromJSON = New System.Windows.Forms.ToolStripMenuItem()
@@ -369,7 +369,7 @@ Partial Class frmMain
     'StatusStrip1
     '
     Me.StatusStrip1.Dock = System.Windows.Forms.DockStyle.None
-    Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblFilesLoaded, Me.pbFilesLoaded, Me.lblFilesLoadedComplete, Me.lblimagesProcessed, Me.pbImagesProcessed, Me.lblImagesProcessedComplete, Me.lblDuplicateGroups, Me.lblTimeElapsed})
+    Me.StatusStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblFilesLoaded, Me.pbFilesLoaded, Me.lblFilesLoadedComplete, Me.lblImagesProcessed, Me.pbImagesProcessed, Me.lblImagesProcessedComplete, Me.lblDuplicateGroups, Me.lblTimeElapsed})
     Me.StatusStrip1.Location = New System.Drawing.Point(0, 0)
     Me.StatusStrip1.Name = "StatusStrip1"
     Me.StatusStrip1.Size = New System.Drawing.Size(783, 22)
@@ -393,12 +393,12 @@ Partial Class frmMain
     Me.lblFilesLoadedComplete.Name = "lblFilesLoadedComplete"
     Me.lblFilesLoadedComplete.Size = New System.Drawing.Size(18, 17)
     '
-    'lblimagesProcessed
+    'lblImagesProcessed
     '
-    Me.lblimagesProcessed.Margin = New System.Windows.Forms.Padding(10, 3, 0, 2)
-    Me.lblimagesProcessed.Name = "lblimagesProcessed"
-    Me.lblimagesProcessed.Size = New System.Drawing.Size(124, 17)
-    Me.lblimagesProcessed.Text = "Images processed: 0/0"
+    Me.lblImagesProcessed.Margin = New System.Windows.Forms.Padding(10, 3, 0, 2)
+    Me.lblImagesProcessed.Name = "lblImagesProcessed"
+    Me.lblImagesProcessed.Size = New System.Drawing.Size(124, 17)
+    Me.lblImagesProcessed.Text = "Images processed: 0/0"
     '
     'pbImagesProcessed
     '
@@ -499,17 +499,17 @@ Partial Class frmMain
     '
     'mnuTools
     '
-    Me.mnuTools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnutestProfiles, Me.mnuAutoSelectProfiles, Me.ToolStripMenuItem3, Me.mnuTestEvaluator})
+    Me.mnuTools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuTestProfiles, Me.mnuAutoSelectProfiles, Me.ToolStripMenuItem3, Me.mnuTestEvaluator})
     Me.mnuTools.Name = "mnuTools"
     Me.mnuTools.Size = New System.Drawing.Size(46, 20)
     Me.mnuTools.Text = "&Tools"
     '
-    'mnutestProfiles
+    'mnuTestProfiles
     '
-    Me.mnutestProfiles.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAddNew, Me.mnuManageExisting, Me.mnuImportFromJSON})
-    Me.mnutestProfiles.Name = "mnutestProfiles"
-    Me.mnutestProfiles.Size = New System.Drawing.Size(180, 22)
-    Me.mnutestProfiles.Text = "Test &Profiles"
+    Me.mnuTestProfiles.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAddNew, Me.mnuManageExisting, Me.mnuImportFromJSON})
+    Me.mnuTestProfiles.Name = "mnuTestProfiles"
+    Me.mnuTestProfiles.Size = New System.Drawing.Size(180, 22)
+    Me.mnuTestProfiles.Text = "Test &Profiles"
     '
     'mnuAddNew
     '
@@ -718,7 +718,7 @@ Partial Class frmMain
   Friend WithEvents StatusStrip1 As StatusStrip
   Friend WithEvents lblFilesLoaded As ToolStripStatusLabel
   Friend WithEvents pbFilesLoaded As ToolStripProgressBar
-  Friend WithEvents lblimagesProcessed As ToolStripStatusLabel
+  Friend WithEvents lblImagesProcessed As ToolStripStatusLabel
   Friend WithEvents pbImagesProcessed As ToolStripProgressBar
   Friend WithEvents lblDuplicateGroups As ToolStripStatusLabel
   Friend WithEvents mnuMain As MenuStrip
@@ -728,7 +728,7 @@ Partial Class frmMain
   Friend WithEvents mnuEdit As ToolStripMenuItem
   Friend WithEvents mnuView As ToolStripMenuItem
   Friend WithEvents mnuTools As ToolStripMenuItem
-  Friend WithEvents mnutestProfiles As ToolStripMenuItem
+  Friend WithEvents mnuTestProfiles As ToolStripMenuItem
   Friend WithEvents mnuAddNew As ToolStripMenuItem
   Friend WithEvents mnuManageExisting As ToolStripMenuItem
   Friend WithEvents mnuHelp As ToolStripMenuItem

@@ -963,7 +963,7 @@ Public Class frmMain
   Private Sub ClearImageGroupPanel()
     'Reset statuses
     lblFilesLoaded.Text = String.Format(FILES_LOADED_FORMAT, 0, 0)
-    lblimagesProcessed.Text = String.Format(IMAGES_PROCESSED_FORMAT, 0, 0)
+    lblImagesProcessed.Text = String.Format(IMAGES_PROCESSED_FORMAT, 0, 0)
     pbFilesLoaded.Value = 0
     pbImagesProcessed.Value = 0
     lblFilesLoadedComplete.Image = Nothing

@@ -86,7 +86,7 @@ Public Class FindDuplicatesTests
     Assert.Equal({"a.png", "a_copy.png", "a_rot.png"}, group.Duplicates.Append(group.FileData).Select(Function(f) f.Name).OrderBy(Function(n) n))
     Assert.Equal({"b.png", "b_copy.png"}, thumbs(0).ImageGroup.Duplicates.Append(thumbs(0).ImageGroup.FileData).Select(Function(f) f.Name).OrderBy(Function(n) n))
     Assert.Equal("Files loaded: 6/6", main.lblFilesLoaded.Text)
-    Assert.Equal("Images processed: 6/6", main.lblimagesProcessed.Text)
+    Assert.Equal("Images processed: 6/6", main.lblImagesProcessed.Text)
     Assert.NotNull(main.lblFilesLoadedComplete.Image)
     Assert.Equal("Duplicate groups: 2", main.lblDuplicateGroups.Text)
 
