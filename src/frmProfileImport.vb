@@ -16,7 +16,7 @@ Public Class frmProfileImport
     End Sub
 
 
-    Private Sub frmTestProfileImport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmProfileImport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 
