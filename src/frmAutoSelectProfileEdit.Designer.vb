@@ -27,8 +27,8 @@ Partial Class frmAutoSelectProfileEdit
         Me.lstProfiles = New System.Windows.Forms.ListBox()
         Me.mnuProfiles = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.mnuDelete = New System.Windows.Forms.ToolStripMenuItem()
-        Me.dgTests = New System.Windows.Forms.DataGridView()
-        Me.colTestType = New System.Windows.Forms.DataGridViewComboBoxColumn()
+        Me.dgSorts = New System.Windows.Forms.DataGridView()
+        Me.colFieldName = New System.Windows.Forms.DataGridViewComboBoxColumn()
         Me.colDescending = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.txtSortOrder = New System.Windows.Forms.NumericUpDown()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -37,7 +37,7 @@ Partial Class frmAutoSelectProfileEdit
         Me.Label1 = New System.Windows.Forms.Label()
         Me.cmdClose = New System.Windows.Forms.Button()
         Me.mnuProfiles.SuspendLayout()
-        CType(Me.dgTests, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dgSorts, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.txtSortOrder, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -65,27 +65,27 @@ Partial Class frmAutoSelectProfileEdit
         Me.mnuDelete.Size = New System.Drawing.Size(180, 22)
         Me.mnuDelete.Text = "&Delete"
         '
-        'dgTests
+        'dgSorts
         '
-        Me.dgTests.AllowUserToResizeRows = False
-        Me.dgTests.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.dgSorts.AllowUserToResizeRows = False
+        Me.dgSorts.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.dgTests.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgTests.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colTestType, Me.colDescending})
-        Me.dgTests.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
-        Me.dgTests.Enabled = False
-        Me.dgTests.Location = New System.Drawing.Point(15, 166)
-        Me.dgTests.Name = "dgTests"
-        Me.dgTests.RowHeadersWidth = 25
-        Me.dgTests.Size = New System.Drawing.Size(303, 166)
-        Me.dgTests.TabIndex = 18
+        Me.dgSorts.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgSorts.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colFieldName, Me.colDescending})
+        Me.dgSorts.EditMode = System.Windows.Forms.DataGridViewEditMode.EditOnEnter
+        Me.dgSorts.Enabled = False
+        Me.dgSorts.Location = New System.Drawing.Point(15, 166)
+        Me.dgSorts.Name = "dgSorts"
+        Me.dgSorts.RowHeadersWidth = 25
+        Me.dgSorts.Size = New System.Drawing.Size(303, 166)
+        Me.dgSorts.TabIndex = 18
         '
-        'colTestType
+        'colFieldName
         '
-        Me.colTestType.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        Me.colTestType.HeaderText = "Type"
-        Me.colTestType.Name = "colTestType"
+        Me.colFieldName.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.colFieldName.HeaderText = "Type"
+        Me.colFieldName.Name = "colFieldName"
         '
         'colDescending
         '
@@ -155,7 +155,7 @@ Partial Class frmAutoSelectProfileEdit
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(330, 373)
         Me.Controls.Add(Me.lstProfiles)
-        Me.Controls.Add(Me.dgTests)
+        Me.Controls.Add(Me.dgSorts)
         Me.Controls.Add(Me.txtSortOrder)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.txtName)
@@ -170,7 +170,7 @@ Partial Class frmAutoSelectProfileEdit
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Auto-Select Profile Edit"
         Me.mnuProfiles.ResumeLayout(False)
-        CType(Me.dgTests, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dgSorts, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.txtSortOrder, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
@@ -180,13 +180,13 @@ Partial Class frmAutoSelectProfileEdit
     Friend WithEvents lstProfiles As ListBox
     Friend WithEvents mnuProfiles As ContextMenuStrip
     Friend WithEvents mnuDelete As ToolStripMenuItem
-    Friend WithEvents dgTests As DataGridView
+    Friend WithEvents dgSorts As DataGridView
     Friend WithEvents txtSortOrder As NumericUpDown
     Friend WithEvents Label3 As Label
     Friend WithEvents txtName As TextBox
     Friend WithEvents Label2 As Label
     Friend WithEvents Label1 As Label
     Friend WithEvents cmdClose As Button
-    Friend WithEvents colTestType As DataGridViewComboBoxColumn
+    Friend WithEvents colFieldName As DataGridViewComboBoxColumn
     Friend WithEvents colDescending As DataGridViewCheckBoxColumn
 End Class

@@ -3,7 +3,7 @@ Public Class frmAutoSelectProfileEdit
 #Region "Member Vars"
     Private profiles As AutoSelectProfileCollection
     Private currentProfile As AutoSelectProfile
-    Private types As List(Of String)
+    Private fieldNames As List(Of String)
 #End Region
 
 #Region "Constructors"
@@ -16,9 +16,9 @@ Public Class frmAutoSelectProfileEdit
         profiles = AutoSelectProfileCollection.GetInstance()
         ' Stored FieldName values must match these strings exactly to show in the grid's combo
         ' column.
-        types = New List(Of String)
-        With types
-            ' The blank first entry lets a row have no type, and PopulateTestDefs drops such rows.
+        fieldNames = New List(Of String)
+        With fieldNames
+            ' The blank first entry lets a row have no field, and PopulateSorts drops such rows.
             .Add("")
             .Add("File name")
             .Add("Folder name")
@@ -31,7 +31,7 @@ Public Class frmAutoSelectProfileEdit
             .Add("Image quality")
         End With
         ' Mono's combo cells show and edit only Items, not a DataSource.
-        colTestType.Items.AddRange(types.ToArray())
+        colFieldName.Items.AddRange(fieldNames.ToArray())
     End Sub
 #End Region
 
@@ -50,7 +50,7 @@ Public Class frmAutoSelectProfileEdit
     Private Sub lstProfiles_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstProfiles.SelectedIndexChanged
         ' Runs before currentProfile changes, so grid edits are stored into the profile being
         ' left, not the one about to be shown.
-        PopulateTestDefs()
+        PopulateSorts()
         currentProfile = lstProfiles.SelectedItem
         FillFields()
     End Sub
@@ -80,7 +80,7 @@ Public Class frmAutoSelectProfileEdit
     Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click
         ' Grid rows are copied into the profile only here and on selection change, so this must
         ' come before Save.
-        PopulateTestDefs()
+        PopulateSorts()
         profiles.Save()
         Me.Close()
     End Sub
@@ -110,31 +110,31 @@ Public Class frmAutoSelectProfileEdit
         If currentProfile Is Nothing Then
             txtName.Enabled = False
             txtSortOrder.Enabled = False
-            dgTests.Enabled = False
+            dgSorts.Enabled = False
             Return
         End If
         txtName.Enabled = True
         txtSortOrder.Enabled = True
-        dgTests.Enabled = True
+        dgSorts.Enabled = True
 
         txtName.Text = currentProfile.Name
         txtSortOrder.Value = currentProfile.SortOrder
 
-        dgTests.Rows.Clear()
+        dgSorts.Rows.Clear()
         If currentProfile.Sorts IsNot Nothing Then
             For Each sort As AutoSelectSortField In currentProfile.Sorts
-                dgTests.Rows.Add(New Object() {sort.FieldName, sort.Descending})
+                dgSorts.Rows.Add(New Object() {sort.FieldName, sort.Descending})
             Next
         End If
         ' Under Mono the cell already in edit mode would otherwise keep showing, and save, no field.
-        dgTests.RefreshEdit()
+        dgSorts.RefreshEdit()
     End Sub
 
-    Private Sub PopulateTestDefs()
+    Private Sub PopulateSorts()
         Dim sortFields As New AutoSelectSortFieldCollection()
         Dim sort As AutoSelectSortField
         If currentProfile IsNot Nothing Then
-            For Each row As DataGridViewRow In dgTests.Rows
+            For Each row As DataGridViewRow In dgSorts.Rows
                 If Not String.IsNullOrEmpty(row.Cells(0).EditedFormattedValue) Then
                     sort = New AutoSelectSortField()
                     ' EditedFormattedValue includes a cell still in edit mode, so an unfinished

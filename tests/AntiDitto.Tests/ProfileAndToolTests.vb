@@ -98,15 +98,15 @@ Public Class ProfileAndToolTests
                       Dim editor = CType(f, frmAutoSelectProfileEdit)
                       editor.txtName.Text = "Biggest"
                       editor.txtSortOrder.Value = 3
-                      editor.dgTests.Rows.Add("File size", True)
-                      editor.dgTests.Rows.Add("", True)
-                      editor.dgTests.Rows.Add("File date", False)
-                      editor.dgTests.RefreshEdit()
+                      editor.dgSorts.Rows.Add("File size", True)
+                      editor.dgSorts.Rows.Add("", True)
+                      editor.dgSorts.Rows.Add("File date", False)
+                      editor.dgSorts.RefreshEdit()
                       editor.ValidateChildren()
                       ' A field picked in the new row, its cell still in edit mode, is kept.
-                      editor.dgTests.CurrentCell = editor.dgTests.Rows(3).Cells(0)
-                      editor.dgTests.BeginEdit(False)
-                      CType(editor.dgTests.EditingControl, ComboBox).SelectedItem = "Image width"
+                      editor.dgSorts.CurrentCell = editor.dgSorts.Rows(3).Cells(0)
+                      editor.dgSorts.BeginEdit(False)
+                      CType(editor.dgSorts.EditingControl, ComboBox).SelectedItem = "Image width"
                       editor.cmdClose.PerformClick()
                     End Sub)
     main.mnuAddNewAutoSelectProfile.PerformClick()
