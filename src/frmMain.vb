@@ -699,7 +699,7 @@ Public Class frmMain
       ' zero.
       bwImageLoader.RunWorkerAsync()
 
-      Dim startingval As Integer
+      Dim readCount As Integer
       Parallel.ForEach(fileinfos,
                              Sub(file As FileInfo, state As ParallelLoopState, index As Long)
                                Dim group As New ImageGroup(file, True)
@@ -708,7 +708,7 @@ Public Class frmMain
                                If group.FileData IsNot Nothing Then
                                  incomingFiles.Enqueue(group)
                                End If
-                               Dim val = Interlocked.Increment(startingval)
+                               Dim val = Interlocked.Increment(readCount)
                                ' Progress is reported about 100 times at most. With 2500 files the
                                ' step is 25; under 100 files the step equals fileCount, so only
                                ' the final file reports.
