@@ -1137,7 +1137,9 @@ Public Class frmMain
       ' A promoted primary brings its own file and picture.
       If thumbitem.FileData IsNot thumbitem.ImageGroup.FileData Then
         thumbitem.FileData = thumbitem.ImageGroup.FileData
+        Dim shown = thumbitem.Image
         thumbitem.Image = New Bitmap(New MemoryStream(thumbitem.ImageGroup.ImageData.ToByteArray(MagickFormat.Jpeg)))
+        shown?.Dispose()
       End If
       thumbitem.Invalidate()
 
